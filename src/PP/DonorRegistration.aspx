@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="DonorRegistration.aspx.vb" Inherits="PP_DonorRegistration" %>
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="DonorRegistration.aspx.vb" Inherits="PP_DonorRegistration" %>
 
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
 <html xmlns="http://www.w3.org/1999/xhtml">
@@ -18,8 +18,18 @@
     <link href="CSS/responsive.css" rel="stylesheet" type="text/css" />
     <link href="CSS/liquid-slider.css" rel="stylesheet" type="text/css" />
     <link href="CSS/animate.css" rel="stylesheet" type="text/css" />
-    <script type="text/javascript" src="../jqueryui/js/jquery-1.9.0.js"></script>
-    <link href="../jqueryui/css/cupertino/jquery-ui-1.10.0.custom.css" rel="stylesheet" />
+    <script type="text/javascript" src="../jqueryui/node_modules/jquery/jquery.js"></script>
+    <script type="text/javascript" src="../jqueryui/node_modules/jquery-ui-dist/jquery-ui.js"></script>
+    <link href="../jqueryui/node_modules/jquery-ui-dist/jquery-ui.css" rel="stylesheet" />
+    <script type="text/javascript">
+        function ShowMessage() {
+            $("#divMessage").show();
+        }
+        function DrawPicker() {
+            $("#txtdob").datepicker({ dateFormat: "dd/mm/yy", changeMonth: true, changeYear: true, yearRange: "-100:+0" });
+        }
+        $(DrawPicker);
+    </script>
 </head>
 <body style="background-color: White;">
     <form id="form1" runat="server">
@@ -138,6 +148,15 @@
                         </td>
                     </tr>
                     <tr>
+                        <td>
+                           Weight<span class="mandatory">*</span>
+                        </td>
+                        <td>
+                            <input type="text" runat="server" id="txtWeight" class="Mandatory" style="width: 30%; "
+                                maxlength="5" placeholder="Weight (kg)" />
+                        </td>
+                    </tr>
+                    <tr>
                         <td>Email<span class="mandatory">*</span>
                         </td>
                         <td>
@@ -150,6 +169,7 @@
                     </div>
                  <input type="button" runat="server" id="btnsave" value="dummy" style="display: none;" />
                 <!--yn_btn-->
+                <input type="button" value="Register" onclick="document.getElementById('btnsave').click();" />
             </ContentTemplate>
         </asp:UpdatePanel>
     </div>
