@@ -82,6 +82,8 @@ Public Class DonorRegistrationTests
         Dim mobile = "9" & DateTime.Now.Ticks Mod 100000000
         Dim html = Register("?pId=P1002&memberid=M9", New Dictionary(Of String, String) From {{"txtmobile", mobile}})
         Assert.Equal("Donor Registered Successfully", Message(html))
+        Assert.Contains("ShowMessage();", html)    ' the browser shows the message and draws the picker again
+        Assert.Contains("DrawPicker();", html)
         Assert.Equal("", ValueOf(html, "txtPatientName"))
         Assert.Equal("0", ValueOf(html, "cmbTitle"))
         Assert.Equal("Ravi Kumar|MR|1990-02-01|4 Hill Street|Block B|Ruwi|Oman|IN|ENG|70|ravi@example.com|asha|H01|P1002|M9|PU7",
