@@ -86,8 +86,8 @@ Public Class DonorRegistrationTests
         Assert.Contains("DrawPicker();", html)
         Assert.Equal("", ValueOf(html, "txtPatientName"))
         Assert.Equal("0", ValueOf(html, "cmbTitle"))
-        Assert.Equal("Ravi Kumar|MR|1990-02-01|4 Hill Street|Block B|Ruwi|Oman|IN|ENG|70|ravi@example.com|asha|H01|P1002|M9|PU7",
-            CStr(Query("SELECT concat_ws('|', donorname, salutation, dob, address1, street_add2, location_add3, city_add4, nationality, occupation, " &
+        Assert.Equal("Ravi Kumar|MR|M|1990-02-01|4 Hill Street|Block B|Ruwi|Oman|IN|ENG|70|ravi@example.com|asha|H01|P1002|M9|PU7",
+            CStr(Query("SELECT concat_ws('|', donorname, salutation, gender, dob, address1, street_add2, location_add3, city_add4, nationality, occupation, " &
                   "weight, email, portaluser, multihospitalcode, patientid, memberid, portalusercode) FROM blood_donor WHERE mobile = '" & mobile & "'")))
     End Sub
 
@@ -111,7 +111,7 @@ Public Class DonorRegistrationTests
     <InlineData("cmbGender", "0", "Please Select a Valid Gender")>
     <InlineData("txtadd1", "", "Please Enter Address")>
     <InlineData("txtmobile", "", "Please Enter Mobile No.")>
-    <InlineData("txtdob", "", "Please Enter Dob")>
+    <InlineData("txtdob", "1/2/1990", "Please Enter Dob")>
     <InlineData("txtdob", "under the minimum age", "Age should be greater than {0}")>
     <InlineData("txtWeight", "", "Please Enter Weight")>
     <InlineData("txtWeight", "under the minimum weight", "Weight Should be greater than {1}")>
@@ -119,7 +119,7 @@ Public Class DonorRegistrationTests
     Public Sub ChecksRefuseBadInput(ByVal field As String, ByVal value As String, ByVal expected As String)
         Dim minimumAge = CInt(Query("SELECT bsn_minage FROM bloodbank_parameters"))
         Dim minimumWeight = CInt(Query("SELECT bsn_weight FROM bloodbank_parameters"))
-        If value = "under the minimum age" Then value = DateTime.Today.AddYears(1 - minimumAge).ToString("dd/MM/yyyy")
+        If value = "under the minimum age" Then value = DateTime.Today.AddYears(-minimumAge).AddMonths(3).ToString("dd/MM/yyyy")
         If value = "under the minimum weight" Then value = CStr(minimumWeight - 1)
         SignIn()
         Dim donors = Query("SELECT count(*) FROM blood_donor")

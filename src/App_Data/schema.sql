@@ -23,7 +23,7 @@ CREATE TABLE bloodbank_parameters (bsn_minage integer NOT NULL, bsn_weight integ
 INSERT INTO bloodbank_parameters VALUES (18, 50);
 
 CREATE TABLE blood_donor (
-    id serial PRIMARY KEY, donorname varchar(40) NOT NULL, salutation varchar(10), dob date, address1 varchar(40), street_add2 varchar(40),
+    id serial PRIMARY KEY, donorname varchar(40) NOT NULL, salutation varchar(10), gender varchar(1), dob date, address1 varchar(40), street_add2 varchar(40),
     location_add3 varchar(40), city_add4 varchar(50), nationality varchar(10), occupation varchar(10), mobile varchar(30), weight numeric,
     email varchar(60), portaluser varchar(50), multihospitalcode varchar(10), patientid varchar(20), memberid varchar(20),
     portalusercode varchar(20) NOT NULL, registeredon timestamp NOT NULL DEFAULT now());

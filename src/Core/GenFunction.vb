@@ -18,7 +18,7 @@ Namespace Cylaza.Mediware.CAS.Core
 
         ' True when text is a date in the format; result is then that date.
         Public Function ConvertToDate(ByVal text As String, ByRef result As Date, ByVal format As String) As Boolean
-            Return Date.TryParseExact(text, format, CultureInfo.InvariantCulture, DateTimeStyles.None, result)
+            Return Date.TryParseExact(text, format, CultureInfo.InvariantCulture, DateTimeStyles.AllowWhiteSpaces, result)
         End Function
 
         ' Appends to the log file that web.config's LogFile setting names.

@@ -3,6 +3,7 @@ Namespace Cylaza.Mediware.CAS.Domain
     Public Class BloodBankDonorDto
         Public Property DonorName As String
         Public Property Salution As String
+        Public Property Gender As String
         Public Property DOB As Date
         Public Property Address1 As String
         Public Property Street_Add2 As String

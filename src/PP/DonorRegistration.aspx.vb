@@ -152,15 +152,16 @@ Public Class PP_DonorRegistration
                 With donordto
                     .DonorName = txtPatientName.Value.Trim()
                     .Salution = cmbTitle.Value
+                    .Gender = cmbGender.Value
                     _genFun.ConvertToDate(txtdob.Value.Trim(), .DOB, "dd/MM/yyyy")
                     .Address1 = txtadd1.Value
                     .Street_Add2 = txtadd2.Value
                     .Location_Add3 = txtadd3.Value
-                    .City_Add4 = cmbCity.Items(cmbCity.SelectedIndex).Text
+                    .City_Add4 = If(cmbCity.SelectedIndex = 0, "", cmbCity.Items(cmbCity.SelectedIndex).Text)
                     .Nationality = cmbNationality.Value
                     .Occupation = cmbOccupation.Value
                     .Mobile = txtmobile.Value.Trim()
-                    .Weight = txtWeight.Value.Trim()
+                    .Weight = Val(txtWeight.Value.Trim())
                     .Email = txtemail.Value.Trim()
                     .User = Session("PortalUser")
                     .MultiHospitalCode = Session("HoCode")
@@ -184,6 +185,8 @@ Public Class PP_DonorRegistration
                 End If
             Catch ex As Exception
                 _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+                divMessage.InnerHtml = "<b> Unable to register Donor </b>"
+                _genFun.RunScript(Me, "ShowMessage();", False)
             End Try
 
 
@@ -236,7 +239,7 @@ Public Class PP_DonorRegistration
             End If
         End If
 
-        If txtdob.Value.Trim.Length = 0 Then
+        If Not _genFun.ConvertToDate(Me.txtdob.Value, New DateTime, "dd/MM/yyyy") Then
             divMessage.InnerHtml = "<b> Please Enter Dob </b>"
             txtdob.Focus()
             _genFun.RunScript(Me, "ShowMessage();", False)
@@ -244,8 +247,8 @@ Public Class PP_DonorRegistration
         Else
             Dim dtDob As New DateTime
             _genFun.ConvertToDate(Me.txtdob.Value, dtDob, "dd/MM/yyyy")
-            Dim tot As Double = (Date.Now.Date - dtDob).TotalDays
-            Dim noyears As Integer = CInt(tot / (365.25))
+            Dim noyears As Integer = Date.Now.Year - dtDob.Year
+            If dtDob.AddYears(noyears) > Date.Now.Date Then noyears -= 1
             If noyears < _age Then
                 divMessage.InnerHtml = "<b> Age should be greater than " & _age & " </b>"
                 txtdob.Focus()
@@ -261,7 +264,7 @@ Public Class PP_DonorRegistration
             _genFun.RunScript(Me, "ShowMessage();", False)
             Return False
         Else
-            If CInt(txtWeight.Value.Trim()) < _weight Then
+            If Val(txtWeight.Value.Trim()) < _weight Then
                 divMessage.InnerHtml = "<b> Weight Should be greater than " & _weight & " </b>"
                 txtWeight.Focus()
                 txtWeight.Value = String.Empty
