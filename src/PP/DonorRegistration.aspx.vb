@@ -239,14 +239,13 @@ Public Class PP_DonorRegistration
             End If
         End If
 
-        If Not _genFun.ConvertToDate(Me.txtdob.Value, New DateTime, "dd/MM/yyyy") Then
+        Dim dtDob As New DateTime
+        If Not _genFun.ConvertToDate(Me.txtdob.Value, dtDob, "dd/MM/yyyy") Then
             divMessage.InnerHtml = "<b> Please Enter Dob </b>"
             txtdob.Focus()
             _genFun.RunScript(Me, "ShowMessage();", False)
             Return False
         Else
-            Dim dtDob As New DateTime
-            _genFun.ConvertToDate(Me.txtdob.Value, dtDob, "dd/MM/yyyy")
             Dim noyears As Integer = Date.Now.Year - dtDob.Year
             If dtDob.AddYears(noyears) > Date.Now.Date Then noyears -= 1
             If noyears < _age Then
